@@ -102,9 +102,13 @@ Public Class BPChartScatter
         getTarget(PulseTagetRange, PulseLower, 11)
 
         Dim mstBPchart As stBPchart = R2CC.setSource2BP(ChartDataTable)
-        ' The old chart is removed only after the data and targets are loaded. Each query then
+        ' The old chart is disposed only after the data and targets are loaded. Each query then
         ' adds a newly built chart control.
+        Dim oldCharts As Control() = panel1.Controls.Cast(Of Control)().ToArray()
         panel1.Controls.Clear()
+        For Each oldChart As Control In oldCharts
+            oldChart.Dispose()
+        Next
         ' The selected index is matched straight to ChartTypeEnum, so the combo box items must
         ' stay in Day, Time, Week order. Any other index leaves the panel empty.
         Select Case (BpDataCondition1.BpChartGroupComboBox1.ComboBox1.SelectedIndex)

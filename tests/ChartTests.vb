@@ -46,8 +46,11 @@ Public Class ChartTests
     Sub StartShowsTheUsersRowsOfTheLastMonth()
         Query("INSERT INTO MResult VALUES (1, 1, 0, @p0, '09:00', 125, 80, 70)", Today.ToString("yyyy/MM/dd"))
         Dim s = Screen()
-        Assert.Equal({125.0F}, Sys(s.Controls("panel1").Controls(0)))
+        Dim first As Control = s.Controls("panel1").Controls(0)
+        Assert.Equal({125.0F}, Sys(first))
         Assert.Equal("Query", s.TT_BPChartScatter.GetToolTip(s.PB_OK))
+        Raise(s.PB_OK, "OnClick")
+        Assert.True(first.IsDisposed)
     End Sub
 
     <Fact>

@@ -65,7 +65,7 @@ Public Class BPChartScatter
             Sqlsentece = Sqlsentece + " and MDate >= '" & DateFrom.ToString("yyyy/MM/dd", CultureInfo.CreateSpecificCulture("en-US")) & "' and MDate <= '" & DateTo.ToString("yyyy/MM/dd", CultureInfo.CreateSpecificCulture("en-US")) & "'"
         End If
 
-        If (Convert.ToInt16(BpDataCondition1.CB_TimeRange.SelectedIndex) <> 0) Then
+        If (BpDataCondition1.CB_TimeRange.SelectedIndex <> 0) Then
             ' Both time bounds are inclusive text comparisons. If the start is later than the end,
             ' no row matches, because the window does not wrap past midnight.
             Sqlsentece = Sqlsentece + " and MTime >= '" & TimeTimeFrom.ToString("HH:mm") & "' and MTime <= '" & TimeTimeTo.ToString("HH:mm") & "'"
@@ -142,7 +142,7 @@ Public Class BPChartScatter
 
                 BP_Line.setSlotName(New String(2) {MainForm.Default.rm.GetString("DataGridView_Sys"), MainForm.Default.rm.GetString("DataGridView_Dia"), MainForm.Default.rm.GetString("Pulse")})
                 BP_Line.setHiLoName(New String(1) {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
-                BP_Line.setAxisTitle(BpDataCondition1.BpChartGroupComboBox1.ComboBox1.Text.ToString, MainForm.Default.rm.GetString("BP") + " (" + getUnitString(My.Settings.SBPUnit) + ")", MainForm.Default.rm.GetString("UserProfile_Heartrate") + " (" + MainForm.Default.rm.GetString("BPM") + ")")
+                BP_Line.setAxisTitle(BpDataCondition1.BpChartGroupComboBox1.ComboBox1.Text, MainForm.Default.rm.GetString("BP") + " (" + getUnitString(My.Settings.SBPUnit) + ")", MainForm.Default.rm.GetString("UserProfile_Heartrate") + " (" + MainForm.Default.rm.GetString("BPM") + ")")
                 BP_Line.TimeStyle = PCLinkMSChart.MPTimeTrendEnum.TimeTrend
                 BP_Line.setShowAverage = MainForm.Default.rm.GetString("RAVG")
                 BP_Line.setPara1TargetRange_Sys(SBPTagetRange, SBPLower, MainForm.Default.rm.GetString("DataGridView_Sys") + " " + MainForm.Default.rm.GetString("TargetRange"))
@@ -177,7 +177,7 @@ Public Class BPChartScatter
 
                 BP_Line.setSlotName(New String(2) {MainForm.Default.rm.GetString("DataGridView_Sys"), MainForm.Default.rm.GetString("DataGridView_Dia"), MainForm.Default.rm.GetString("Pulse")})
                 BP_Line.setHiLoName(New String(1) {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
-                BP_Line.setAxisTitle(BpDataCondition1.BpChartGroupComboBox1.ComboBox1.Text.ToString, MainForm.Default.rm.GetString("BP") + " (" + getUnitString(My.Settings.SBPUnit) + ")", MainForm.Default.rm.GetString("UserProfile_Heartrate") + " (" + MainForm.Default.rm.GetString("BPM") + ")")
+                BP_Line.setAxisTitle(BpDataCondition1.BpChartGroupComboBox1.ComboBox1.Text, MainForm.Default.rm.GetString("BP") + " (" + getUnitString(My.Settings.SBPUnit) + ")", MainForm.Default.rm.GetString("UserProfile_Heartrate") + " (" + MainForm.Default.rm.GetString("BPM") + ")")
                 BP_Line.setShowAverage = MainForm.Default.rm.GetString("RAVG")
                 BP_Line.setPara1TargetRange_Sys(SBPTagetRange, SBPLower, MainForm.Default.rm.GetString("DataGridView_Sys") + " " + MainForm.Default.rm.GetString("TargetRange"))
                 BP_Line.setPara1TargetRange_Dia(DBPTagetRange, DBPLower, MainForm.Default.rm.GetString("DataGridView_Dia") + " " + MainForm.Default.rm.GetString("TargetRange"))

@@ -81,7 +81,7 @@ Public Class BPChartScatter
         Dim ChartDataTable As DataTable = findData_MResult(Sqlsentece)
         ' With selection 99 no date filter was applied, so the span for the daily chart is taken
         ' from the first and last returned rows. That only gives the earliest and latest dates
-        ' because of the Order by clause below.
+        ' because of the Order by clause above.
         If (Convert.ToInt16(BpDataCondition1.CB_DataRange.SelectedValue) = 99) Then
             If (ChartDataTable.Rows.Count > 0) Then
                 DateFrom = Convert.ToDateTime(ChartDataTable.Rows(0).Item("Mdate").ToString())
